@@ -73,7 +73,6 @@ Public Class BeschrifteteListBox
     End Property
 
     Protected Overrides Sub Render(ByVal Ausgabe As System.Web.UI.HtmlTextWriter)
-        AddAttributesToRender(Ausgabe)
         C_BeschriftungsLabel = New Label
         C_BeschriftungsLabel.Text = Beschriftung
 

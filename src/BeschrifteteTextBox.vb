@@ -64,6 +64,19 @@ Public Class BeschrifteteTextBox
     Protected Overrides Sub Render(ByVal Ausgabe As System.Web.UI.HtmlTextWriter)
 
         Me.EnsureChildControls()
+        If BeschriftungsStyle <> "" Then C_BeschriftungsLabel.CssClass = BeschriftungsStyle
+        ' Side positions are separated by a space, and top or bottom positions by a line break.
+        Dim Trenner As String = " "
+        If BeschriftungsAusrichtung = Ausrichtung.Oben Or BeschriftungsAusrichtung = Ausrichtung.Unten Then Trenner = "<br>"
+        If BeschriftungsAusrichtung = Ausrichtung.Links Or BeschriftungsAusrichtung = Ausrichtung.Oben Then
+            C_BeschriftungsLabel.RenderControl(Ausgabe)
+            Ausgabe.Write(Trenner)
+            MyBase.Render(Ausgabe)
+        Else
+            MyBase.Render(Ausgabe)
+            Ausgabe.Write(Trenner)
+            C_BeschriftungsLabel.RenderControl(Ausgabe)
+        End If
 
     End Sub
 

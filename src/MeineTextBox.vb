@@ -50,7 +50,7 @@ Public Class MeineTextBox
     End Property
 
     Protected Overrides Sub Render(ByVal output As System.Web.UI.HtmlTextWriter)
-        output.WriteBeginTag(Beschriftung)
+        output.Write(Beschriftung)
         output.Write(Text)
     End Sub
 

@@ -32,9 +32,9 @@ Public Class PostbackCounter1
 
     Protected Overrides Sub Render(ByVal Ausgabe As System.Web.UI.HtmlTextWriter)
         AddAttributesToRender(Ausgabe)
-        Ausgabe.WriteBeginTag("span")
+        Ausgabe.RenderBeginTag("span")
         Ausgabe.Write("Anzahl PostBacks = " & AnzahlPostBacks)
-        Ausgabe.WriteEndTag("span")
+        Ausgabe.RenderEndTag()
     End Sub
 
     ''' <summary>
