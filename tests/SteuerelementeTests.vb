@@ -7,11 +7,16 @@ Imports System.Threading
 Public Class SteuerelementeTests
 
     ''' <summary>
-    ''' Leaves out the automatic names of unnamed text boxes, which depend on the order of the children.
+    ''' Renders the control that Neu makes for each alignment value and compares it with the
+    ''' expected layout, in which B stands for the caption and T for the input. The automatic names
+    ''' of unnamed text boxes are left out: they depend on the order of the children.
     ''' </summary>
-    Private Shared Function HtmlOhneAutoNamen(ByVal C As Control) As String
-        Return Text.RegularExpressions.Regex.Replace(Html(C), " name(=""(\w+\$)?ctl\d+"")?", "")
-    End Function
+    Private Shared Sub PruefeAusrichtungen(ByVal Neu As Func(Of Integer, Control), ByVal Erwartet() As String, ByVal B As String, ByVal T As String, Optional ByVal Huelle As String = "{0}")
+        For Ausrichtung As Integer = 0 To Erwartet.Length - 1
+            Dim Ergebnis As String = Text.RegularExpressions.Regex.Replace(Html(Neu(Ausrichtung)), " name(=""(\w+\$)?ctl\d+"")?(?=[ />])", "")
+            Assert.Equal(String.Format(Huelle, Erwartet(Ausrichtung).Replace("B", B).Replace("T", T)), Ergebnis)
+        Next
+    End Sub
 
     Private Shared Function Html(ByVal C As Control) As String
         ' FindControl builds the children first, as the page's PreRender does.
@@ -57,61 +62,36 @@ Public Class SteuerelementeTests
 
     <Fact>
     Public Sub ErweiterteDropDownList_Beschriftungspositionen()
-        Dim L As New ErweiterteDropDownList With {.ID = "d", .Label = "Land", .LabelStyle = "titel", .DropDownListStyle = "liste"}
-        L.Items.Add("CH")
-        Dim Liste As String = "<select name=""d"" id=""d"" class=""liste"">" & vbLf & vbTab & "<option value=""CH"">CH</option>" & vbLf & vbLf & "</select>"
-        Dim Beschriftung As String = "<span class=""titel"">Land</span>"
-        L.LabelPosition = ErweiterteDropDownList.LabelPositionsType.Oben
-        Assert.Equal(Beschriftung & "<br>" & Liste, Html(L))
-        L.LabelPosition = ErweiterteDropDownList.LabelPositionsType.Links
-        Assert.Equal(Beschriftung & "&nbsp;" & Liste, Html(L))
-        L.LabelPosition = ErweiterteDropDownList.LabelPositionsType.Rechts
-        Assert.Equal(Liste & "&nbsp;" & Beschriftung, Html(L))
+        PruefeAusrichtungen(Function(A)
+                                Dim L As New ErweiterteDropDownList With {.ID = "d", .Label = "Land", .LabelStyle = "titel", .DropDownListStyle = "liste", .LabelPosition = A}
+                                L.Items.Add("CH")
+                                Return L
+                            End Function, {"B<br>T", "T&nbsp;B", "B&nbsp;T"}, "<span class=""titel"">Land</span>",
+                            "<select name=""d"" id=""d"" class=""liste"">" & vbLf & vbTab & "<option value=""CH"">CH</option>" & vbLf & vbLf & "</select>")
     End Sub
 
     <Fact>
     Public Sub ErweiterteTextbox2_Beschriftungspositionen()
-        Dim T As New ErweiterteTextbox2 With {.ID = "t", .Text = "x", .Label = "Tel", .LabelStyle = "titel", .TextboxStyle = "feld"}
-        Dim Box As String = "<input type=""text"" value=""x"" name=""t"" id=""t"" class=""feld"" />"
-        Dim Beschriftung As String = "<span class=""titel"">Tel</span>"
-        T.LabelPosition = ErweiterteTextbox2.LabelPositionsType.Oben
-        Assert.Equal(Beschriftung & "<br>" & Box, Html(T))
-        T.LabelPosition = ErweiterteTextbox2.LabelPositionsType.Links
-        Assert.Equal(Beschriftung & "&nbsp;" & Box, Html(T))
-        T.LabelPosition = ErweiterteTextbox2.LabelPositionsType.Unten
-        Assert.Equal(Box & "<br>" & Beschriftung, Html(T))
-        T.LabelPosition = ErweiterteTextbox2.LabelPositionsType.Rechts
-        Assert.Equal(Box & "&nbsp;" & Beschriftung, Html(T))
+        PruefeAusrichtungen(Function(A) New ErweiterteTextbox2 With {.ID = "t", .Text = "x", .Label = "Fon", .LabelStyle = "titel", .TextboxStyle = "feld", .LabelPosition = A},
+                            {"B<br>T", "T<br>B", "T&nbsp;B", "B&nbsp;T"}, "<span class=""titel"">Fon</span>", "<input type=""text"" value=""x"" name=""t"" id=""t"" class=""feld"" />")
     End Sub
 
     <Fact>
     Public Sub BeschrifteteTextBox2_Beschriftungspositionen()
-        Dim Erwartet() As String = {"B T", "B<br>T", "T B", "T<br>B"}
-        For Ausrichtung As Integer = 0 To 3
-            Dim C As New BeschrifteteTextBox2 With {.ID = "b", .Beschriftung = "Ort", .BeschriftungsStyle = "titel", .TextBoxText = "Bern", .TextBoxStyle = "feld"}
-            C.BeschriftungsAusrichtung = Ausrichtung
-            Assert.Equal(Erwartet(Ausrichtung).Replace("B", "<span class=""titel"">Ort</span>").Replace("T", "<input type=""text"" value=""Bern"" class=""feld"" />"), HtmlOhneAutoNamen(C))
-        Next
+        PruefeAusrichtungen(Function(A) New BeschrifteteTextBox2 With {.ID = "b", .Beschriftung = "Ort", .BeschriftungsStyle = "titel", .TextBoxText = "Bern", .TextBoxStyle = "feld", .BeschriftungsAusrichtung = A},
+                            {"B T", "B<br>T", "T B", "T<br>B"}, "<span class=""titel"">Ort</span>", "<input type=""text"" value=""Bern"" class=""feld"" />")
     End Sub
 
     <Fact>
     Public Sub ZusammengesetzteTextBox_Beschriftungspositionen()
-        Dim Erwartet() As String = {"B<br>T", "T<br>B", "T&nbsp;B", "B&nbsp;T"}
-        For Ausrichtung As Integer = 0 To 3
-            Dim C As New ZusammengesetzteTextBox With {.ID = "z", .Label = "Str", .Text = "Weg 1"}
-            C.LabelAusrichtung = Ausrichtung
-            Assert.Equal("<span id=""z"">" & Erwartet(Ausrichtung).Replace("B", "<span>Str</span>").Replace("T", "<input type=""text"" value=""Weg 1"" />") & "</span>", HtmlOhneAutoNamen(C))
-        Next
+        PruefeAusrichtungen(Function(A) New ZusammengesetzteTextBox With {.ID = "z", .Label = "Str", .Text = "Weg 1", .LabelAusrichtung = A},
+                            {"B<br>T", "T<br>B", "T&nbsp;B", "B&nbsp;T"}, "<span>Str</span>", "<input type=""text"" value=""Weg 1"" />", "<span id=""z"">{0}</span>")
     End Sub
 
     <Fact>
     Public Sub ErweiterteTextBox_LayoutOhnePflichtfeld()
-        Dim Erwartet() As String = {"B&nbsp;T", "T&nbsp;B", "B<br>T", "T<br>B"}
-        For Ausrichtung As Integer = 0 To 3
-            Dim C As New ErweiterteTextBox With {.ID = "e", .Beschriftung = "PLZ", .Text = "123", .EingabeErforderlich = False, .EingabeFehltWarnung = "Fehlt!"}
-            C.BeschriftungAusrichtung = Ausrichtung
-            Assert.Equal("<span id=""e"">" & Erwartet(Ausrichtung).Replace("B", "<span>PLZ</span>").Replace("T", "<input type=""text"" value=""123"" name=""e$text1"" id=""e_text1"" />") & "</span>", Html(C))
-        Next
+        PruefeAusrichtungen(Function(A) New ErweiterteTextBox With {.ID = "e", .Beschriftung = "PLZ", .Text = "123", .EingabeErforderlich = False, .EingabeFehltWarnung = "Fehlt!", .BeschriftungAusrichtung = A},
+                            {"B&nbsp;T", "T&nbsp;B", "B<br>T", "T<br>B"}, "<span>PLZ</span>", "<input type=""text"" value=""123"" name=""e$text1"" id=""e_text1"" />", "<span id=""e"">{0}</span>")
     End Sub
 
     <Fact>
@@ -121,22 +101,14 @@ Public Class SteuerelementeTests
 
     <Fact>
     Public Sub BeschrifteteListBox_BeschriftungTraegtNurIhreKlasse()
-        Dim Erwartet() As String = {"B L", "B<br>L", "L B", "L<br>B"}
-        For Ausrichtung As Integer = 0 To 3
-            Dim C As New BeschrifteteListBox With {.ID = "l1", .CssClass = "liste", .BeschriftungsStyle = "titel", .Beschriftung = "Farbe"}
-            C.BeschriftungsAusrichtung = Ausrichtung
-            Assert.Equal(Erwartet(Ausrichtung).Replace("B", "<span class=""titel"">Farbe</span>").Replace("L", "<select name=""l1"" size=""4"" id=""l1"" class=""liste"">" & vbLf & vbLf & "</select>"), Html(C))
-        Next
+        PruefeAusrichtungen(Function(A) New BeschrifteteListBox With {.ID = "l1", .CssClass = "liste", .BeschriftungsStyle = "titel", .Beschriftung = "Farbe", .BeschriftungsAusrichtung = A},
+                            {"B T", "B<br>T", "T B", "T<br>B"}, "<span class=""titel"">Farbe</span>", "<select name=""l1"" size=""4"" id=""l1"" class=""liste"">" & vbLf & vbLf & "</select>")
     End Sub
 
     <Fact>
     Public Sub BeschrifteteTextBox_Beschriftungspositionen()
-        Dim Erwartet() As String = {"B T", "B<br>T", "T B", "T<br>B"}
-        For Ausrichtung As Integer = 0 To 3
-            Dim C As New BeschrifteteTextBox With {.ID = "n", .Text = "Max", .Beschriftung = "Name", .BeschriftungsStyle = "titel"}
-            C.BeschriftungsAusrichtung = Ausrichtung
-            Assert.Equal(Erwartet(Ausrichtung).Replace("B", "<span class=""titel"">Name</span>").Replace("T", "<input type=""text"" value=""Max"" name=""n"" id=""n"" />"), Html(C))
-        Next
+        PruefeAusrichtungen(Function(A) New BeschrifteteTextBox With {.ID = "n", .Text = "Max", .Beschriftung = "Name", .BeschriftungsStyle = "titel", .BeschriftungsAusrichtung = A},
+                            {"B T", "B<br>T", "T B", "T<br>B"}, "<span class=""titel"">Name</span>", "<input type=""text"" value=""Max"" name=""n"" id=""n"" />")
     End Sub
 
 End Class
