@@ -10,7 +10,8 @@ Imports System.Text.RegularExpressions
 Public Class Beispielserver
     Implements IDisposable
 
-    Public Const Adresse As String = "http://127.0.0.1:8093/Default.aspx"
+    Private Const Port As String = "8093"
+    Public Const Adresse As String = "http://127.0.0.1:" & Port & "/Default.aspx"
     Private ReadOnly Start As Process
 
     Public Sub New()
@@ -18,7 +19,7 @@ Public Class Beispielserver
         Do Until File.Exists(Path.Combine(Ordner, "Beispiel", "start"))
             Ordner = Path.GetDirectoryName(Ordner.TrimEnd("/"c))
         Loop
-        Start = Process.Start(New ProcessStartInfo("bash", Path.Combine(Ordner, "Beispiel", "start") & " 8093") With {.UseShellExecute = False})
+        Start = Process.Start(New ProcessStartInfo("bash", Path.Combine(Ordner, "Beispiel", "start") & " " & Port) With {.UseShellExecute = False})
         For Versuch As Integer = 1 To 120
             Try
                 Call New WebClient().DownloadString(Adresse)

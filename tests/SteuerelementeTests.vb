@@ -8,13 +8,13 @@ Public Class SteuerelementeTests
 
     ''' <summary>
     ''' Renders the control that Neu makes for each alignment value and compares it with the
-    ''' expected layout, in which B stands for the caption and T for the input. The automatic names
+    ''' expected layout, in which {0} stands for the caption and {1} for the input. The automatic names
     ''' of unnamed text boxes are left out: they depend on the order of the children.
     ''' </summary>
     Private Shared Sub PruefeAusrichtungen(ByVal Neu As Func(Of Integer, Control), ByVal Erwartet() As String, ByVal B As String, ByVal T As String, Optional ByVal Huelle As String = "{0}")
         For Ausrichtung As Integer = 0 To Erwartet.Length - 1
             Dim Ergebnis As String = Text.RegularExpressions.Regex.Replace(Html(Neu(Ausrichtung)), " name(=""(\w+\$)?ctl\d+"")?(?=[ />])", "")
-            Assert.Equal(String.Format(Huelle, Erwartet(Ausrichtung).Replace("B", B).Replace("T", T)), Ergebnis)
+            Assert.Equal(String.Format(Huelle, String.Format(Erwartet(Ausrichtung), B, T)), Ergebnis)
         Next
     End Sub
 
@@ -66,32 +66,32 @@ Public Class SteuerelementeTests
                                 Dim L As New ErweiterteDropDownList With {.ID = "d", .Label = "Land", .LabelStyle = "titel", .DropDownListStyle = "liste", .LabelPosition = A}
                                 L.Items.Add("CH")
                                 Return L
-                            End Function, {"B<br>T", "T&nbsp;B", "B&nbsp;T"}, "<span class=""titel"">Land</span>",
+                            End Function, {"{0}<br>{1}", "{1}&nbsp;{0}", "{0}&nbsp;{1}"}, "<span class=""titel"">Land</span>",
                             "<select name=""d"" id=""d"" class=""liste"">" & vbLf & vbTab & "<option value=""CH"">CH</option>" & vbLf & vbLf & "</select>")
     End Sub
 
     <Fact>
     Public Sub ErweiterteTextbox2_Beschriftungspositionen()
         PruefeAusrichtungen(Function(A) New ErweiterteTextbox2 With {.ID = "t", .Text = "x", .Label = "Fon", .LabelStyle = "titel", .TextboxStyle = "feld", .LabelPosition = A},
-                            {"B<br>T", "T<br>B", "T&nbsp;B", "B&nbsp;T"}, "<span class=""titel"">Fon</span>", "<input type=""text"" value=""x"" name=""t"" id=""t"" class=""feld"" />")
+                            {"{0}<br>{1}", "{1}<br>{0}", "{1}&nbsp;{0}", "{0}&nbsp;{1}"}, "<span class=""titel"">Fon</span>", "<input type=""text"" value=""x"" name=""t"" id=""t"" class=""feld"" />")
     End Sub
 
     <Fact>
     Public Sub BeschrifteteTextBox2_Beschriftungspositionen()
         PruefeAusrichtungen(Function(A) New BeschrifteteTextBox2 With {.ID = "b", .Beschriftung = "Ort", .BeschriftungsStyle = "titel", .TextBoxText = "Bern", .TextBoxStyle = "feld", .BeschriftungsAusrichtung = A},
-                            {"B T", "B<br>T", "T B", "T<br>B"}, "<span class=""titel"">Ort</span>", "<input type=""text"" value=""Bern"" class=""feld"" />")
+                            {"{0} {1}", "{0}<br>{1}", "{1} {0}", "{1}<br>{0}"}, "<span class=""titel"">Ort</span>", "<input type=""text"" value=""Bern"" class=""feld"" />")
     End Sub
 
     <Fact>
     Public Sub ZusammengesetzteTextBox_Beschriftungspositionen()
         PruefeAusrichtungen(Function(A) New ZusammengesetzteTextBox With {.ID = "z", .Label = "Str", .Text = "Weg 1", .LabelAusrichtung = A},
-                            {"B<br>T", "T<br>B", "T&nbsp;B", "B&nbsp;T"}, "<span>Str</span>", "<input type=""text"" value=""Weg 1"" />", "<span id=""z"">{0}</span>")
+                            {"{0}<br>{1}", "{1}<br>{0}", "{1}&nbsp;{0}", "{0}&nbsp;{1}"}, "<span>Str</span>", "<input type=""text"" value=""Weg 1"" />", "<span id=""z"">{0}</span>")
     End Sub
 
     <Fact>
     Public Sub ErweiterteTextBox_LayoutOhnePflichtfeld()
         PruefeAusrichtungen(Function(A) New ErweiterteTextBox With {.ID = "e", .Beschriftung = "PLZ", .Text = "123", .EingabeErforderlich = False, .EingabeFehltWarnung = "Fehlt!", .BeschriftungAusrichtung = A},
-                            {"B&nbsp;T", "T&nbsp;B", "B<br>T", "T<br>B"}, "<span>PLZ</span>", "<input type=""text"" value=""123"" name=""e$text1"" id=""e_text1"" />", "<span id=""e"">{0}</span>")
+                            {"{0}&nbsp;{1}", "{1}&nbsp;{0}", "{0}<br>{1}", "{1}<br>{0}"}, "<span>PLZ</span>", "<input type=""text"" value=""123"" name=""e$text1"" id=""e_text1"" />", "<span id=""e"">{0}</span>")
     End Sub
 
     <Fact>
@@ -102,13 +102,13 @@ Public Class SteuerelementeTests
     <Fact>
     Public Sub BeschrifteteListBox_BeschriftungTraegtNurIhreKlasse()
         PruefeAusrichtungen(Function(A) New BeschrifteteListBox With {.ID = "l1", .CssClass = "liste", .BeschriftungsStyle = "titel", .Beschriftung = "Farbe", .BeschriftungsAusrichtung = A},
-                            {"B T", "B<br>T", "T B", "T<br>B"}, "<span class=""titel"">Farbe</span>", "<select name=""l1"" size=""4"" id=""l1"" class=""liste"">" & vbLf & vbLf & "</select>")
+                            {"{0} {1}", "{0}<br>{1}", "{1} {0}", "{1}<br>{0}"}, "<span class=""titel"">Farbe</span>", "<select name=""l1"" size=""4"" id=""l1"" class=""liste"">" & vbLf & vbLf & "</select>")
     End Sub
 
     <Fact>
     Public Sub BeschrifteteTextBox_Beschriftungspositionen()
         PruefeAusrichtungen(Function(A) New BeschrifteteTextBox With {.ID = "n", .Text = "Max", .Beschriftung = "Name", .BeschriftungsStyle = "titel", .BeschriftungsAusrichtung = A},
-                            {"B T", "B<br>T", "T B", "T<br>B"}, "<span class=""titel"">Name</span>", "<input type=""text"" value=""Max"" name=""n"" id=""n"" />")
+                            {"{0} {1}", "{0}<br>{1}", "{1} {0}", "{1}<br>{0}"}, "<span class=""titel"">Name</span>", "<input type=""text"" value=""Max"" name=""n"" id=""n"" />")
     End Sub
 
 End Class
