@@ -7,6 +7,7 @@ Imports System.Web.UI.WebControls
 ''' </summary>
 Public Class BeschrifteteTextBox2
     Inherits System.Web.UI.WebControls.WebControl
+    Implements INamingContainer
     Public Enum Ausrichtung As Byte
         Links = 0
         Oben = 1
@@ -101,6 +102,8 @@ Public Class BeschrifteteTextBox2
         Dim T As New TextBox
         T.Text = TextBoxText
         If TextBoxStyle <> "" Then T.CssClass = TextBoxStyle
+        ' The posted input goes back into TextBoxText, so it is kept in ViewState.
+        AddHandler T.TextChanged, Sub(Sender As Object, E As EventArgs) TextBoxText = T.Text
 
         If BeschriftungsAusrichtung = Ausrichtung.Links Then
             Controls.Add(B)

@@ -25,7 +25,7 @@ Public Class DatumZeitAnzeige
     ''' </summary>
     Private _SystemDatumZeit As Boolean = True
     Private _DatumZeit As DateTime
-    Private _Nebeneinander As Boolean
+    Private _Nebeneinander As Boolean = True
     Private _UhrzeitStyle As UhrzeitFormatType = UhrzeitFormatType.Kurzformat
     Private _DatumFormat As DatumFormatType = DatumFormatType.Kurzformat
 

@@ -14,7 +14,7 @@ Public Class ErweiterteTextBox
     ''' and write them directly, keep their values across rebuilds.
     ''' </summary>
     Private C_Text As New System.Web.UI.WebControls.TextBox
-    Private C_Beschriftung As New System.Web.UI.WebControls.Label
+    Private C_Beschriftung As New System.Web.UI.WebControls.Label With {.Text = "Beschriftung"}
     ' Mögliche Ausrichtungen des Textes und seiner Beschriftung
     Public Enum Ausrichtung As Byte
         links = 0   ' Beschriftung links des Eingabefeldes

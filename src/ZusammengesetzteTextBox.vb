@@ -14,7 +14,7 @@ Public Class ZusammengesetzteTextBox
     ''' Plain fields, not ViewState, so these values are not restored on postback unless they are
     ''' set again.
     ''' </summary>
-    Private _Text As String
+    Private _Text As String = "<Bitte eingeben>"
     Private _Label As String
     Private _LabelAusrichtung As LabelAusrichtungsArten
 
@@ -31,10 +31,13 @@ Public Class ZusammengesetzteTextBox
               Description("Der eingegebene Text des Steuerelemente")> _
     Public Property Text() As String
         Get
+            ' Once the children exist, the box holds the posted input.
+            If ChildControlsCreated Then Return C_TextBox.Text
             Return _Text
         End Get
         Set(ByVal value As String)
             _Text = value
+            C_TextBox.Text = value
         End Set
     End Property
     Public Property Label() As String
@@ -63,11 +66,9 @@ Public Class ZusammengesetzteTextBox
 
         C_Label.Text = _Label
         C_TextBox.Text = _Text
-    End Sub
-    Protected Overrides Sub RenderChildren(ByVal writer As System.Web.UI.HtmlTextWriter)
 
-        ' Children are added here, during rendering, so the layout follows LabelAusrichtung as it
-        ' stands at render time.
+        ' Children are added here, before the page loads the posted data into the box, so the
+        ' layout follows LabelAusrichtung as it stands when they are created.
         If Me.LabelAusrichtung = LabelAusrichtungsArten.links Then
             Me.Controls.Add(C_Label)
             Me.Controls.Add(New LiteralControl("&nbsp;"))
@@ -85,11 +86,10 @@ Public Class ZusammengesetzteTextBox
             Me.Controls.Add(New LiteralControl("<br>"))
             Me.Controls.Add(C_Label)
         End If
-        MyBase.RenderChildren(writer)
     End Sub
     Protected Overrides Sub Render(ByVal writer As System.Web.UI.HtmlTextWriter)
-        ' Builds the children before the base Render, which writes the outer tag and then calls
-        ' RenderChildren above.
+        ' Builds the children before the base Render, which writes the outer tag and then the
+        ' children.
         Me.EnsureChildControls()
         MyBase.Render(writer)
 

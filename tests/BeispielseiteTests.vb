@@ -40,9 +40,12 @@ Public Class BeispielseiteTests
     End Sub
 
     <Fact>
-    Public Sub BeschrifteteTextBox_BehaeltEingabe()
+    Public Sub TextBoxen_BehaltenEingabe()
         Dim B As New Besucher
-        Assert.Contains("<span class=""titel"">Name</span> <input type=""text"" value=""Max"" name=""Name"" id=""Name"" />", B.Senden("Name", "Max"))
+        Dim Seite As String = B.Senden("Name", "Max", "Ort$ctl01", "Genf", "Strasse$ctl01", "Ring 2")
+        Assert.Contains("<span class=""titel"">Name</span> <input type=""text"" value=""Max"" name=""Name"" id=""Name"" />", Seite)
+        Assert.Contains("<input type=""text"" value=""Genf"" name=""Ort$ctl01"" />", Seite)
+        Assert.Contains("<input type=""text"" value=""Ring 2"" name=""Strasse$ctl01"" />", Seite)
     End Sub
 
 End Class

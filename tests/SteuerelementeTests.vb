@@ -45,11 +45,11 @@ Public Class SteuerelementeTests
             Dim D As New DatumZeitAnzeige
             D.DatumZeit = New Date(2024, 3, 5, 14, 7, 9)
             Assert.False(D.SystemDatumZeit)
-            Assert.Equal("<span>05.03.2024<br>14:07</span>", Html(D))
-            D.Nebeneinander = True
+            Assert.Equal("<span>05.03.2024&nbsp;14:07</span>", Html(D))
+            D.Nebeneinander = False
             D.DatumsAnzeige = DatumZeitAnzeige.DatumFormatType.Langformat
             D.UhrzeitFormat = DatumZeitAnzeige.UhrzeitFormatType.Langformat
-            Assert.Equal("<span>Dienstag, 5. März 2024&nbsp;14:07:09</span>", Html(D))
+            Assert.Equal("<span>Dienstag, 5. März 2024<br>14:07:09</span>", Html(D))
             D.DatumsAnzeige = DatumZeitAnzeige.DatumFormatType.Keine
             Assert.Equal("<span>14:07:09</span>", Html(D))
             D.DatumsAnzeige = DatumZeitAnzeige.DatumFormatType.Kurzformat
@@ -86,12 +86,26 @@ Public Class SteuerelementeTests
     Public Sub ZusammengesetzteTextBox_Beschriftungspositionen()
         PruefeAusrichtungen(Function(A) New ZusammengesetzteTextBox With {.ID = "z", .Label = "Str", .Text = "Weg 1", .LabelAusrichtung = A},
                             {"{0}<br>{1}", "{1}<br>{0}", "{1}&nbsp;{0}", "{0}&nbsp;{1}"}, "<span>Str</span>", "<input type=""text"" value=""Weg 1"" />", "<span id=""z"">{0}</span>")
+        Assert.Contains("value=""&lt;Bitte eingeben>""", Html(New ZusammengesetzteTextBox))
+    End Sub
+
+    <Fact>
+    Public Sub GesendeteEingabe_ErreichtTextEigenschaften()
+        Dim Z As New ZusammengesetzteTextBox
+        Dim B As New BeschrifteteTextBox2 With {.TextBoxText = "Bern"}
+        For Each Feld As IPostBackDataHandler In {Z.FindControl("ctl01"), B.FindControl("ctl01")}
+            ' As the page does: the posted value is loaded, then the change is raised.
+            If Feld.LoadPostData("f", New Specialized.NameValueCollection From {{"f", "Genf"}}) Then Feld.RaisePostDataChangedEvent()
+        Next
+        Assert.Equal("Genf", Z.Text)
+        Assert.Equal("Genf", B.TextBoxText)
     End Sub
 
     <Fact>
     Public Sub ErweiterteTextBox_LayoutOhnePflichtfeld()
         PruefeAusrichtungen(Function(A) New ErweiterteTextBox With {.ID = "e", .Beschriftung = "PLZ", .Text = "123", .EingabeErforderlich = False, .EingabeFehltWarnung = "Fehlt!", .BeschriftungAusrichtung = A},
                             {"{0}&nbsp;{1}", "{1}&nbsp;{0}", "{0}<br>{1}", "{1}<br>{0}"}, "<span>PLZ</span>", "<input type=""text"" value=""123"" name=""e$text1"" id=""e_text1"" />", "<span id=""e"">{0}</span>")
+        Assert.StartsWith("<span><span>Beschriftung</span>", Html(New ErweiterteTextBox With {.EingabeErforderlich = False}))
     End Sub
 
     <Fact>
