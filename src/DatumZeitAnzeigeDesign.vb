@@ -4,7 +4,7 @@ Imports System.Web.UI.WebControls
 Public Class DatumZeitAnzeigeDesign
     Inherits System.Web.UI.Design.ControlDesigner
     Public Overrides Function GetDesignTimeHtml() As String
-        Dim C As DatumZeitAnzeige = DirectCast(Me.Component, ZalmeZo.WebSteuerelemente.DatumZeitAnzeige)
+        Dim C As DatumZeitAnzeige = DirectCast(Me.Component, DatumZeitAnzeige)
         ' With neither date nor time shown, the designer displays a placeholder instead of an
         ' empty span.
         If C.DatumsAnzeige = DatumZeitAnzeige.DatumFormatType.Keine And C.UhrzeitFormat = DatumZeitAnzeige.UhrzeitFormatType.Keine Then Return GetEmptyDesignTimeHtml
@@ -13,14 +13,12 @@ Public Class DatumZeitAnzeigeDesign
         Return MyBase.GetDesignTimeHtml
     End Function
     Protected Overrides Function GetEmptyDesignTimeHtml() As String
-        Dim s As String = "Es wird weder Uhrzeit noch Datum angezeigt!"
-        Return CreatePlaceHolderDesignTimeHtml(s)
+        Return CreatePlaceHolderDesignTimeHtml("Es wird weder Uhrzeit noch Datum angezeigt!")
     End Function
     ''' <summary>
     ''' If base rendering throws, the exception message is shown in the design-time placeholder.
     ''' </summary>
     Protected Overrides Function GetErrorDesignTimeHtml(ByVal e As System.Exception) As String
-        Dim s As String = "Es ist ein Fehler Aufgetreten! " & e.Message
-        Return CreatePlaceHolderDesignTimeHtml(s)
+        Return CreatePlaceHolderDesignTimeHtml("Es ist ein Fehler Aufgetreten! " & e.Message)
     End Function
 End Class

@@ -30,10 +30,10 @@ Public Class ErweiterteTextBox
     <System.ComponentModel.Category("Darstellung"), System.ComponentModel.DefaultValue("Beschriftung")> _
     Public Property Beschriftung() As String ' Anschriff des Textfeldes
         Get
-            Return CStr(C_Beschriftung.Text)
+            Return C_Beschriftung.Text
         End Get
         Set(ByVal Wert As String)
-            C_Beschriftung.Text = CStr(Wert)
+            C_Beschriftung.Text = Wert
             ' Marking the children as not created makes the next EnsureChildControls rebuild the
             ' layout with the new value.
             ChildControlsCreated = False
@@ -53,10 +53,10 @@ Public Class ErweiterteTextBox
     <System.ComponentModel.Description("Der eigentliche Text"), System.ComponentModel.Category("Daten")> _
     Public Property Text() As String
         Get
-            Return CStr(C_Text.Text)
+            Return C_Text.Text
         End Get
         Set(ByVal Wert As String)
-            C_Text.Text = CStr(Wert)
+            C_Text.Text = Wert
             ChildControlsCreated = False
         End Set
     End Property

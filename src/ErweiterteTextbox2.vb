@@ -72,11 +72,9 @@ Public Class ErweiterteTextbox2
     Editor("System.Web.UI.Design.ImageUrlEditor", GetType(System.Drawing.Design.UITypeEditor))> _
     Public Property Symbol() As String
         Get
-            Dim s As String
             ' Unlike the other properties, Symbol lives in ViewState and survives postbacks. An
             ' unset value reads as Nothing.
-            s = ViewState("Symbol")
-            Return s
+            Return ViewState("Symbol")
         End Get
         Set(ByVal Value As String)
             ViewState("Symbol") = Value
