@@ -26,7 +26,7 @@ Public Class DatumZeitAnzeige
     Private _SystemDatumZeit As Boolean = True
     Private _DatumZeit As DateTime
     Private _Nebeneinander As Boolean = True
-    Private _UhrzeitStyle As UhrzeitFormatType = UhrzeitFormatType.Kurzformat
+    Private _UhrzeitFormat As UhrzeitFormatType = UhrzeitFormatType.Kurzformat
     Private _DatumFormat As DatumFormatType = DatumFormatType.Kurzformat
 
     <Bindable(False), Category("Darstellung"), DefaultValue(True), Description("Gibt an ob automatisch die aktuelle Systemzeit verwendet werden soll, oder der manuell gesetzte Wert.")> _
@@ -67,10 +67,10 @@ Public Class DatumZeitAnzeige
     <Category("Darstellung"), DefaultValue(UhrzeitFormatType.Kurzformat), Description("Format der Uhrzeit")> _
     Public Property UhrzeitFormat() As UhrzeitFormatType
         Get
-            Return _UhrzeitStyle
+            Return _UhrzeitFormat
         End Get
         Set(ByVal Wert As UhrzeitFormatType)
-            _UhrzeitStyle = Wert
+            _UhrzeitFormat = Wert
         End Set
     End Property
 

@@ -8,18 +8,14 @@ Imports System.Web.UI.WebControls
 Public Class Marquee
     Inherits WebControl
 
-    ''' <summary>
-    ''' The field is declared as _text and used as _Text; VB ignores case, so both names refer to
-    ''' the same field.
-    ''' </summary>
     Private _text As String
     <DefaultValue(""), Bindable(True), Category("Appearance")> _
     Public Property Text() As String
         Get
-            Return _Text
+            Return _text
         End Get
         Set(ByVal value As String)
-            _Text = value
+            _text = value
         End Set
     End Property
     Protected Overrides Sub Render(ByVal output As System.Web.UI.HtmlTextWriter)
